@@ -122,9 +122,9 @@ Public Class ReportPackage
         m_Properties.Load(xDoc)
         ' If the package was saved without a title, this returns the report file's name without
         ' extension.
-        m_Properties.Title = xDoc.XPathQuery("CyvoFenReport/report").Attributes.Item("name").Value
+        m_Properties.Title = xDoc.XPathQuery("CyvoFenReport/report").Attributes.ItemOf("name").Value
         m_ReportFile = xDoc.XPathQuery("CyvoFenReport/report").InnerText
-        m_Procedure.Procedure = xDoc.XPathQuery("CyvoFenReport/query").Attributes.Item("name").Value
+        m_Procedure.Procedure = xDoc.XPathQuery("CyvoFenReport/query").Attributes.ItemOf("name").Value
         ' The comparison ignores case. For the placeholder, Procedure is reset to empty so
         ' GetQueryString regenerates the default script, and QueryString and Database are left as
         ' they were.
@@ -132,7 +132,7 @@ Public Class ReportPackage
 
             m_Procedure.QueryString = xDoc.XPathQuery("CyvoFenReport/query").InnerText
             ' Throws ArgumentException if the stored name is not a Databases member.
-            m_Procedure.Database = [Enum].Parse(GetType(Databases), xDoc.XPathQuery("CyvoFenReport/query").Attributes.Item("database").Value)
+            m_Procedure.Database = [Enum].Parse(GetType(Databases), xDoc.XPathQuery("CyvoFenReport/query").Attributes.ItemOf("database").Value)
 
         Else
             m_Procedure.Procedure = String.Empty
@@ -151,7 +151,7 @@ Public Class ReportPackage
                 Try
                     ' Encoding.Default matches the decoding XMLFromFile uses for files that are
                     ' not .sql, .txt or .rdl.
-                    m_FileList.Add(xNode.Attributes.Item("name").Value, System.Text.Encoding.Default.GetBytes(xNode.InnerText))
+                    m_FileList.Add(xNode.Attributes.ItemOf("name").Value, System.Text.Encoding.Default.GetBytes(xNode.InnerText))
                 Catch
                 End Try
             Next
