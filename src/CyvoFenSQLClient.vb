@@ -105,7 +105,25 @@ Public Class CyvoFenSQLClient
    End Function
 
    Public Function ExecuteDataSet(ByVal sql As String) As DataSet
-      Return Nothing
+      Dim cmd As SqlCommand = New SqlCommand(sql, m_sqlConn)
+      Dim da As SqlDataAdapter = New SqlDataAdapter(cmd)
+      Dim ds As DataSet = New DataSet()
+
+      Try
+         ' As in ExecuteDataTable, an open connection is reused and closed below.
+         m_sqlConn.Open()
+      Catch
+         ' connection already open...
+      End Try
+
+      da.Fill(ds)
+
+      m_sqlConn.Close()
+      da.Dispose()
+      da = Nothing
+      cmd.Dispose()
+      cmd = Nothing
+      Return ds
    End Function
 
    Public Function ExecuteDataTable(ByVal sql As String, Optional ByVal tableName As String = "") As DataTable
