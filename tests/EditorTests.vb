@@ -17,6 +17,24 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub MainFormStartsAnEditorAndSavesItsPackage()
+        Settings.CompanyName = "Acme"
+        Using Main As New MainForm
+            Main.Show()
+            Assert.True(Main.btnSave.Enabled)
+            Dim Editor As ReportPackageEditor = Main.pnlReportHolder.Controls.OfType(Of ReportPackageEditor)().Single()
+            Editor.txtReportFileName.Text = WriteFile(Folder, "Sales.rdl", "<Report/>")
+            Editor.cmbProc.SelectedIndex = 1
+            Editor.cmbDateType.SelectedItem = "No Date Parameters"
+            Editor.ReportPackage.PackageFile = Path.Combine(Folder, "Sales.nsr")
+
+            Main.btnSave.PerformClick()
+            Assert.Equal("Sales.nsr Saved.", Main.lblStatus.Text)
+            Assert.True(File.Exists(Editor.ReportPackage.PackageFile))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EditorOpenedFromPackageWritesReportBesideItAndShowsItsOptions()
         Dim Saved As New ReportPackage("")
         Saved.ReportFile = WriteFile(Folder, "Sales.rdl", "<Report>&amp;</Report>")
