@@ -79,8 +79,8 @@ Namespace OneSource.File
         ''' </summary>
         Public Shared Function MakeSafeXML(ByVal Text As String) As String
             Dim Safe As New System.Text.StringBuilder(Text.Length)
-            For Each Character As Char In Text
-                If XmlConvert.IsXmlChar(Character) OrElse Char.IsSurrogate(Character) Then Safe.Append(Character)
+            For Index As Integer = 0 To Text.Length - 1
+                If XmlConvert.IsXmlChar(Text(Index)) OrElse Char.IsSurrogatePair(Text, Index) OrElse (Index > 0 AndAlso Char.IsSurrogatePair(Text, Index - 1)) Then Safe.Append(Text(Index))
             Next
             Return Safe.ToString()
         End Function
