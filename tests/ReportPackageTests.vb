@@ -45,6 +45,7 @@ Public Class ReportPackageTests
         Saved.Procedure.Procedure = "GetSales"
         Saved.Procedure.ProcedurePath = WriteFile(Folder, "GetSales.sql", Script)
         Saved.Procedure.SprocFromFile = True
+        Saved.Procedure.Database = ReportPackage.Databases.NSPortal
         ' Every flag is saved as the opposite of its default, so one that is not read back shows.
         Dim Flags As String() = {"Enabled", "UseStartEndDates", "UseEndDate", "UseDateToProc", "Unit", "District", "Region", "All", "DisplayParameters", "DateSelect", "Day", "Week", "FlashPayPeriod", "CommitedPayPeriod", "Period", "Month", "Quarter"}
         For Each Flag As String In Flags
@@ -58,6 +59,7 @@ Public Class ReportPackageTests
         Assert.Equal(Report, Loaded.ReportFile)
         Assert.Equal("GetSales", Loaded.Procedure.Procedure)
         Assert.Equal(Script, Loaded.Procedure.QueryString)
+        Assert.Equal(ReportPackage.Databases.NSPortal, Loaded.Procedure.Database)
         For Each Flag As String In Flags
             Assert.Equal(CallByName(Saved.Properties, Flag, CallType.Get), CallByName(Loaded.Properties, Flag, CallType.Get))
         Next
