@@ -86,10 +86,13 @@ Public Class CyvoFenSQLClient
 
       ' Open throws if the connection is already open, for example after ExecuteReader.
       m_sqlConn.Open()
-      iCount = cmd.ExecuteNonQuery
-      cmd.Dispose()
-      cmd = Nothing
-      m_sqlConn.Close()
+      Try
+         iCount = cmd.ExecuteNonQuery
+      Finally
+         cmd.Dispose()
+         cmd = Nothing
+         m_sqlConn.Close()
+      End Try
 
       Return iCount
    End Function
@@ -116,9 +119,11 @@ Public Class CyvoFenSQLClient
          ' connection already open...
       End Try
 
-      da.Fill(ds)
-
-      m_sqlConn.Close()
+      Try
+         da.Fill(ds)
+      Finally
+         If m_sqlConn IsNot Nothing Then m_sqlConn.Close()
+      End Try
       da.Dispose()
       da = Nothing
       cmd.Dispose()
@@ -144,10 +149,12 @@ Public Class CyvoFenSQLClient
       ' add a select command proprty and fill table
 
       da.SelectCommand = cmd
-      da.Fill(dt)
-
-      ' close the connection;
-      m_sqlConn.Close()
+      Try
+         da.Fill(dt)
+      Finally
+         ' close the connection; after a failed test there is none, and Fill's error stands.
+         If m_sqlConn IsNot Nothing Then m_sqlConn.Close()
+      End Try
       da.Dispose()
       da = Nothing
       cmd.Dispose()
@@ -179,17 +186,21 @@ Public Class CyvoFenSQLClient
       ' below.
       If m_sqlConn.State <> ConnectionState.Open Then m_sqlConn.Open()
 
-      dr = cmd.ExecuteReader
-      If dr.Read() = True Then
-         value = dr(0)
-      Else
-         ' No rows gives Nothing, while a null in the first column comes back as DBNull.
-         value = Nothing
-      End If
-      dr.Close()
+      Try
+         dr = cmd.ExecuteReader
+         If dr.Read() = True Then
+            value = dr(0)
+         Else
+            ' No rows gives Nothing, while a null in the first column comes back as DBNull.
+            value = Nothing
+         End If
+         dr.Close()
+      Finally
+         ' Closing the connection also closes a reader left open by an error.
+         m_sqlConn.Close()
+      End Try
       cmd = Nothing
       dr = Nothing
-      m_sqlConn.Close()
       Return value         ' return column value....
    End Function
 
@@ -229,6 +240,10 @@ Public Class CyvoFenSQLClient
          MsgBox(sqe.Message.ToString)
       Catch e As Exception
          Throw e
+      Finally
+         ' On an error the connection is still open, perhaps in another database; closing it
+         ' returns it to the pool, which resets it before the next Open.
+         m_sqlConn.Close()
       End Try
 
       Return Nothing
@@ -266,6 +281,8 @@ Public Class CyvoFenSQLClient
          Throw sqe
       Catch e As Exception
          Throw e
+      Finally
+         m_sqlConn.Close()
       End Try
    End Function
 
@@ -301,6 +318,8 @@ Public Class CyvoFenSQLClient
          Throw sqe
       Catch e As Exception
          Throw e
+      Finally
+         m_sqlConn.Close()
       End Try
    End Function
 
@@ -336,6 +355,8 @@ Public Class CyvoFenSQLClient
          Throw sqe
       Catch e As Exception
          Throw e
+      Finally
+         m_sqlConn.Close()
       End Try
    End Function
 

@@ -59,10 +59,12 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub EditorListsProceduresAndSavesTheChosenScript()
-        Settings.ConnectionString = Database.ConnectionString()
+        Settings.ConnectionString = Database.ConnectionString("nowhere")
         Dim Editor As ReportPackageEditor = Shown(New ReportPackageEditor())
         Dim Items As Func(Of IEnumerable(Of String)) = Function() Editor.cmbProc.Items.Cast(Of Object)().Select(Function(Item) Editor.cmbProc.GetItemText(Item)).ToList()
 
+        Assert.Equal({"Your connection string appears to be invalid. Check Tools->Options."}, MessageBoxes(Sub() Editor.cmbProc.SelectedIndex = 3))
+        Editor.ReportPackage.Procedure.ConnectionString = Database.ConnectionString()
         Editor.cmbProc.SelectedIndex = 3
         Assert.Equal({"Select One...", "No Stored Procedure Required", "From File", "GetUnits", "GetUnitSales"}, Items())
         Database.Server.Execute("cyvofen", "CREATE PROC [dbo].[AddedLater] AS" & vbCrLf & "SELECT 'it''s' AS Quote")
@@ -127,6 +129,13 @@ Public Class DatabaseTests
         Dim Missing As SqlException = Assert.Throws(Of SqlException)(Sub() Client.ExecuteDataTable("exec sp_helptext 'NoSuchProc'"))
         Assert.Equal("The object 'NoSuchProc' does not exist in database 'cyvofen' or is invalid for this operation.", Missing.Errors(0).Message)
         Assert.StartsWith("The SQL Server stand-in does not support this statement", Assert.Throws(Of SqlException)(Sub() Client.ExecuteValue("SELECT 1")).Message)
+
+        ' A failed statement or listing leaves the connection closed, so the next call can open it.
+        For Each Failing As Action In {Sub() Client.ExecuteNonQuery("SELECT 1"), Sub() Client.ExecuteValue("SELECT 1"), Sub() Client.ExecuteDataTable("SELECT 1"), Sub() Client.ExecuteDataSet("SELECT 1"),
+                                       Sub() Client.GetTableList("nowhere"), Sub() Client.GetViewList("nowhere"), Sub() Client.GetSPList("nowhere")}
+            Assert.Throws(Of SqlException)(Failing)
+            Assert.Equal(ConnectionState.Closed, Client.SQLConnection.State)
+        Next
 
         ' After listing master's procedures, the client is back in its own database.
         Client.GetSPList("master")
