@@ -9,8 +9,8 @@ Imports System.Windows.Forms
 Public Class ReportPackage
     Private m_Properties As New ReportProperties
     ''' <summary>
-    ''' Keys are attachment names. Before Save, values are file paths, because Save reads each one
-    ''' through XMLFromFile. After Load, values are byte arrays.
+    ''' Keys are attachment names. Values are file paths, which Save reads through XMLFromFile, or
+    ''' after Load byte arrays, which Save writes back as the text Load read them from.
     ''' </summary>
     Private m_FileList As New Hashtable
     Private m_Procedure As StoredProcedure
@@ -106,7 +106,11 @@ Public Class ReportPackage
         ' single quote.
         For Each FileName In m_FileList.Keys
             xDoc.CreateXPath("file", "CyvoFenReport/files", "name", FileName)
-            xDoc.AppendNode("CyvoFenReport/files/file[@name='" & FileName & "']", XMLFromFile(m_FileList.Item(FileName)))
+            If TypeOf m_FileList.Item(FileName) Is Byte() Then
+                xDoc.AppendNode("CyvoFenReport/files/file[@name='" & FileName & "']", XML.MakeSafeXML(System.Text.Encoding.Default.GetString(m_FileList.Item(FileName))))
+            Else
+                xDoc.AppendNode("CyvoFenReport/files/file[@name='" & FileName & "']", XMLFromFile(m_FileList.Item(FileName)))
+            End If
         Next
         xDoc = Nothing
 

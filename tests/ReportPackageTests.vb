@@ -70,10 +70,14 @@ Public Class ReportPackageTests
     End Sub
 
     <Fact>
-    Public Sub PlaceholderProcedureLoadsAsNoProcedure()
+    Public Sub LoadedPackageWithPlaceholderProcedureSavesAgain()
         Dim Saved As ReportPackage = NewPackage()
         Saved.Save()
-        Assert.Equal("", Reload(Saved).Procedure.Procedure)
+        Dim Loaded As ReportPackage = Reload(Saved)
+        Assert.Equal("", Loaded.Procedure.Procedure)
+
+        Loaded.Save()
+        Assert.Equal("logo & <b>", Text.Encoding.Default.GetString(CType(Reload(Loaded).Files("logo.txt"), Byte())))
     End Sub
 
     <Fact>
