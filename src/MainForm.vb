@@ -158,6 +158,7 @@ Public Class MainForm
         m_CurrentReport.Dock = DockStyle.Fill
         pnlReportHolder.Controls.Clear()
         pnlReportHolder.Controls.Add(m_CurrentReport)
+        btnSave.Enabled = True
       End If
     End Using
   End Sub

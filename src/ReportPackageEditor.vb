@@ -141,7 +141,15 @@ Public Class ReportPackageEditor
       ' Path.Combine returns its second argument when that argument is rooted, so the full path
       ' set here is also the path checked and written below.
       txtReportFileName.Text = IO.Path.Combine(Path.GetDirectoryName(m_ReportPackage.PackageFile), m_ReportPackage.Properties.Title & ".rdl")
-      txtStoredProcedure.Text = m_ReportPackage.Procedure.Procedure
+      ' The loaded script is written beside the package and chosen "From File", so saving again keeps
+      ' it. A package without a procedure chooses "No Stored Procedure Required".
+      If m_ReportPackage.Procedure.Procedure = String.Empty Then
+        cmbProc.SelectedIndex = 1
+      Else
+        cmbProc.SelectedIndex = 2
+        txtStoredProcedure.Text = IO.Path.Combine(Path.GetDirectoryName(m_ReportPackage.PackageFile), m_ReportPackage.Procedure.Procedure & ".sql")
+        If Not File.Exists(txtStoredProcedure.Text) Then File.WriteAllText(txtStoredProcedure.Text, m_ReportPackage.Procedure.QueryString)
+      End If
       If Not File.Exists(IO.Path.Combine(Path.GetDirectoryName(m_ReportPackage.PackageFile), txtReportFileName.Text)) Then
         File.WriteAllText(IO.Path.Combine(Path.GetDirectoryName(m_ReportPackage.PackageFile), txtReportFileName.Text), m_ReportPackage.ReportFile)
       End If
@@ -281,10 +289,14 @@ Public Class ReportPackageEditor
     For Each SupportFile As String In lstFileList.Items
       If File.Exists(SupportFile) Then
         Try
-          ' Entries are keyed by bare file name, so two paths ending in the same name collide. An
-          ' Add that throws is skipped with no error message.
+          ' Entries are keyed by bare file name, so two paths ending in the same name collide. The
+          ' same path twice is kept once; another file of that name is an error.
           m_ReportPackage.Files.Add(Path.GetFileName(SupportFile), SupportFile)
         Catch
+          If m_ReportPackage.Files(Path.GetFileName(SupportFile)) <> SupportFile Then
+            m_ErrorMessage &= "- " & Path.GetFileName(SupportFile) & ": File name already used." & Environment.NewLine
+            BoolReturnVal = False
+          End If
         End Try
       Else
         m_ErrorMessage &= "- " & Path.GetFileName(SupportFile) & ": File does not exist." & Environment.NewLine
@@ -302,6 +314,8 @@ Public Class ReportPackageEditor
       cmbDateType.SelectedItem = "End Date"
     ElseIf m_ReportPackage.Properties.UseStartEndDates Then
       cmbDateType.SelectedItem = "Start and End Dates"
+    Else
+      cmbDateType.SelectedItem = "No Date Parameters"
     End If
 
     chkDateDay.Checked = m_ReportPackage.Properties.Day
@@ -319,6 +333,17 @@ Public Class ReportPackageEditor
     chkOnNational.Checked = m_ReportPackage.Properties.All
     chkDisplayParameters.Checked = m_ReportPackage.Properties.DisplayParameters
 
+    ' SaveToObject puts the company name before the description, so it is taken off here.
+    txtDescription.Text = m_ReportPackage.Properties.Description
+    If txtDescription.Text.StartsWith(String.Format("[{0}] ", My.Settings.CompanyName)) Then txtDescription.Text = txtDescription.Text.Substring(My.Settings.CompanyName.Length + 3)
+
+    ' Supporting files are written beside the package as the report is, so the list holds paths
+    ' that SaveToObject reads again.
+    For Each FileName As String In m_ReportPackage.Files.Keys
+      Dim SupportFile As String = IO.Path.Combine(Path.GetDirectoryName(m_ReportPackage.PackageFile), FileName)
+      If Not File.Exists(SupportFile) Then File.WriteAllBytes(SupportFile, m_ReportPackage.Files(FileName))
+      lstFileList.Items.Add(SupportFile)
+    Next
   End Sub
 
   Private Sub RefreshStoredProcedures()

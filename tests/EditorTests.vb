@@ -53,6 +53,34 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub EditorOpenedFromPackageSavesItUnchanged()
+        Settings.CompanyName = "Acme"
+        Dim Saved As New ReportPackage("")
+        Saved.ReportFile = WriteFile(Folder, "Sales.rdl", "<Report/>")
+        Saved.PackageFile = Path.Combine(NewFolder(), "Sales.nsr")
+        Saved.Procedure.Procedure = "GetSales"
+        Saved.Procedure.ProcedurePath = WriteFile(Folder, "GetSales.sql", "CREATE PROCEDURE GetSales AS SELECT 1")
+        Saved.Procedure.SprocFromFile = True
+        Saved.Properties.UseStartEndDates = False
+        Saved.Properties.Day = False
+        Saved.Properties.Description = "[Acme] Monthly sales"
+        Saved.Files.Add("logo.txt", WriteFile(Folder, "logo.txt", "logo"))
+        Saved.Save()
+
+        Dim Editor As ReportPackageEditor = Shown(New ReportPackageEditor(Saved.PackageFile))
+        Assert.True(CBool(Editor.SaveToObject()), Editor.ErrorMessage)
+        Editor.ReportPackage.Save()
+
+        Dim Loaded As New ReportPackage("")
+        Loaded.PackageFile = Saved.PackageFile
+        Loaded.Load()
+        Assert.Equal("CREATE PROCEDURE GetSales AS SELECT 1", Loaded.Procedure.QueryString)
+        Assert.False(Loaded.Properties.UseStartEndDates)
+        Assert.Equal("[Acme] Monthly sales", Loaded.Properties.Description)
+        Assert.Equal("logo", Text.Encoding.Default.GetString(CType(Loaded.Files("logo.txt"), Byte())))
+    End Sub
+
+    <Fact>
     Public Sub SaveToObjectCollectsEveryErrorOfAnEmptyEditor()
         Dim Editor As ReportPackageEditor = Shown(New ReportPackageEditor())
         Editor.chkDateDay.Checked = True
@@ -73,11 +101,15 @@ Public Class EditorTests
         Editor.cmbProc.SelectedIndex = 2
         Editor.txtStoredProcedure.Text = Path.Combine(Folder, "missing.sql")
         Editor.cmbDateType.SelectedItem = "Start and End Dates"
+        ' The same file twice is kept once; another file of the same name can't be stored beside it.
+        Dim Logo As String = WriteFile(Folder, "logo.txt", "logo")
+        Editor.lstFileList.Items.AddRange({Logo, Logo, WriteFile(NewFolder(), "logo.txt", "other")})
 
         Assert.False(CBool(Editor.SaveToObject()))
         Assert.Equal("- Invalid Report RDL path." & vbLf &
                      "- Invalid Stored Procedure file." & vbLf &
-                     "- No Date Range options selected." & vbLf, Editor.ErrorMessage.Replace(vbCr, ""))
+                     "- No Date Range options selected." & vbLf &
+                     "- logo.txt: File name already used." & vbLf, Editor.ErrorMessage.Replace(vbCr, ""))
     End Sub
 
     Private Function ValidEditor() As ReportPackageEditor
