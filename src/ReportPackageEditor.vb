@@ -334,8 +334,9 @@ Public Class ReportPackageEditor
     chkDisplayParameters.Checked = m_ReportPackage.Properties.DisplayParameters
 
     ' SaveToObject puts the company name before the description, so it is taken off here.
+    Dim CompanyPrefix As String = String.Format("[{0}] ", My.Settings.CompanyName)
     txtDescription.Text = m_ReportPackage.Properties.Description
-    If txtDescription.Text.StartsWith(String.Format("[{0}] ", My.Settings.CompanyName)) Then txtDescription.Text = txtDescription.Text.Substring(My.Settings.CompanyName.Length + 3)
+    If txtDescription.Text.StartsWith(CompanyPrefix) Then txtDescription.Text = txtDescription.Text.Substring(CompanyPrefix.Length)
 
     ' Supporting files are written beside the package as the report is, so the list holds paths
     ' that SaveToObject reads again.
