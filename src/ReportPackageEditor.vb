@@ -354,40 +354,39 @@ Public Class ReportPackageEditor
     ' chosen path.
     m_DetectIndexChange = False
     Dim SqlQuery As String = "SELECT [name] FROM sysobjects WHERE xtype='P' ORDER BY [name]"
-    Dim SprocsQueryResultsAs As String = ""
-    Dim SprocsDataSet As DataTable
+    Dim SprocsTable As DataTable
 
     Try
       Dim SqlServer As New CyvoFenSQLClient(m_ReportPackage.Procedure.ConnectionString)
-      SprocsDataSet = SqlServer.ExecuteDataTable(SqlQuery, SprocsQueryResultsAs)
+      SprocsTable = SqlServer.ExecuteDataTable(SqlQuery, "")
 
       ' Add the fixed choices to the procs.
       'Set up label to use for "From File"
-      Dim WorkRow As DataRow = SprocsDataSet.NewRow()
+      Dim WorkRow As DataRow = SprocsTable.NewRow()
       WorkRow(0) = "From File"
       ' Rows are inserted at 0 in reverse, giving "Select One...", "No Stored Procedure Required",
       ' "From File", then the procedures. Indices 0 to 2 keep the meaning of the designer items,
       ' and procedures start at index 3.
-      SprocsDataSet.Rows.InsertAt(WorkRow, 0)
+      SprocsTable.Rows.InsertAt(WorkRow, 0)
 
       'Set up label to use for "No Stored Procedure Required"
-      WorkRow = SprocsDataSet.NewRow()
+      WorkRow = SprocsTable.NewRow()
       WorkRow(0) = "No Stored Procedure Required"
-      SprocsDataSet.Rows.InsertAt(WorkRow, 0)
+      SprocsTable.Rows.InsertAt(WorkRow, 0)
 
       'Set up label to use for "Select One"
-      WorkRow = SprocsDataSet.NewRow()
+      WorkRow = SprocsTable.NewRow()
       WorkRow(0) = "Select One..."
-      SprocsDataSet.Rows.InsertAt(WorkRow, 0)
+      SprocsTable.Rows.InsertAt(WorkRow, 0)
 
-      'Populate the cmbProc with our dataset
-      cmbProc.DataSource = SprocsDataSet
+      'Populate the cmbProc with our table
+      cmbProc.DataSource = SprocsTable
       cmbProc.DisplayMember = "name"
 
-      m_StoredProcs = SprocsDataSet
+      m_StoredProcs = SprocsTable
 
       ' Free the objects.
-      SprocsDataSet = Nothing
+      SprocsTable = Nothing
       SqlServer = Nothing
 
     Catch ex As InvalidOperationException
