@@ -65,7 +65,7 @@ Public Class ReportPackage
             File.Delete(m_PackageFile)
         End If
 
-        Dim FileName, Values As String
+        Dim FileName, QueryName As String
         Dim xDoc As New OneSource.OneSource.File.XML(m_PackageFile, "")
         xDoc.Create("CyvoFenReport")
         xDoc.CreateXPath("version", "CyvoFenReport", "", "")
@@ -92,14 +92,14 @@ Public Class ReportPackage
         ' This is read before GetQueryString runs, because that call rewrites Procedure and
         ' Database. An empty name is saved as the placeholder "GetObjectsCount", which Load turns
         ' back into an empty name.
-        Values = m_Procedure.Procedure
-        If m_Procedure.Procedure = String.Empty Then Values = "GetObjectsCount"
-        xDoc.CreateXPath("query", "CyvoFenReport", "name", Values)
+        QueryName = m_Procedure.Procedure
+        If m_Procedure.Procedure = String.Empty Then QueryName = "GetObjectsCount"
+        xDoc.CreateXPath("query", "CyvoFenReport", "name", QueryName)
         ' Database is written by enum name (e.g. "CyvoFen") and read back with Enum.Parse, so
         ' renaming an enum member breaks older packages. For the placeholder, this value is
         ' written before GetQueryString forces CyvoFen, and Load ignores it.
-        xDoc.CreateAttribute("CyvoFenReport/query[@name='" & Values & "']", "database", m_Procedure.Database.ToString)
-        xDoc.AppendNode("CyvoFenReport/query[@name='" & Values & "']", XML.MakeSafeXML(m_Procedure.GetQueryString))
+        xDoc.CreateAttribute("CyvoFenReport/query[@name='" & QueryName & "']", "database", m_Procedure.Database.ToString)
+        xDoc.AppendNode("CyvoFenReport/query[@name='" & QueryName & "']", XML.MakeSafeXML(m_Procedure.GetQueryString))
 
         xDoc.CreateXPath("files", "CyvoFenReport", "", "")
         ' Attachment names end up inside quoted XPath predicates, so they must not contain a
