@@ -224,8 +224,7 @@ Public Class ReportPackage
             Else
 
                 Dim Table As DataTable
-                Dim Con As CyvoFenSQLClient = Nothing
-                Con = New CyvoFenSQLClient(ConnectionString)
+                Dim Con As New CyvoFenSQLClient(ConnectionString)
                 ' Single quotes are doubled so the name stays inside the SQL string literal.
                 ' sp_helptext returns the definition split over rows, and the first column of each
                 ' row is joined back in order.
@@ -623,9 +622,7 @@ Public Class ReportPackage
 
 
     Private Function GetThisVersion() As String
-        Dim Version As String = "1.0"
-        Version = Application.ProductVersion.Split(".")(0) & "." & Application.ProductVersion.Split(".")(1)
-        Return Version
+        Return Application.ProductVersion.Split(".")(0) & "." & Application.ProductVersion.Split(".")(1)
     End Function
 
     Private Function XMLFromFile(ByVal FileName As String) As String
